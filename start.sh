@@ -1,12 +1,12 @@
 #!/usr/bin/env bash
-# Starts the site on 127.0.0.1: PostgreSQL with the schema loaded, the Mono FastCGI server and
+# Builds and starts the site on 127.0.0.1: PostgreSQL with the schema loaded, the Mono FastCGI server and
 # nginx. Run it again to restart the web servers. Ports: PORT (default 8080), FCGI_PORT (9000).
 set -e
 cd "$(dirname "$0")"
 PORT=${PORT:-8080}
 FCGI_PORT=${FCGI_PORT:-9000}
 bash install.sh
-[ -f src/bin/App.dll ] || dotnet build src/App.vbproj
+dotnet build src/App.vbproj
 
 pg_ctlcluster 15 main start >/dev/null 2>&1 || pg_ctlcluster 15 main status >/dev/null
 su postgres -c "psql -q" <<'SQL'

@@ -94,13 +94,12 @@ Public Class Browser
         For i = 0 To changes.Length - 1 Step 2
             fields(If(changes(i).Contains("$"), changes(i), Prefix & changes(i))) = changes(i + 1)
         Next
-        Dim request As New HttpRequestMessage(HttpMethod.Post, Address) With {.Content = New FormUrlEncodedContent(fields)}
         If async Then
             fields("ctl00$ScriptManager1") = Prefix & "upd1|" & fields("__EVENTTARGET")
             fields("__ASYNCPOST") = "true"
-            request.Content = New FormUrlEncodedContent(fields)
-            request.Headers.Add("X-MicrosoftAjax", "Delta=true")
         End If
+        Dim request As New HttpRequestMessage(HttpMethod.Post, Address) With {.Content = New FormUrlEncodedContent(fields)}
+        If async Then request.Headers.Add("X-MicrosoftAjax", "Delta=true")
         Take(Client.SendAsync(request).Result)
     End Sub
 
