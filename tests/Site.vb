@@ -17,9 +17,10 @@ Public Module Site
         Return Date.Today.AddDays(offset).ToString("dd/MM/yyyy", CultureInfo.InvariantCulture)
     End Function
 
+    Private ReadOnly Connection As String = XDocument.Load(WebConfig).Descendants("add").First(Function(e) e.@name = "Indent").@connectionString
+
     Public Sub Sql(ByVal text As String, ByVal ParamArray values() As Object)
-        Dim connection = XDocument.Load(WebConfig).Descendants("add").First(Function(e) e.@name = "Indent").@connectionString
-        Using con As New NpgsqlConnection(connection), cmd As New NpgsqlCommand(text, con)
+        Using con As New NpgsqlConnection(Connection), cmd As New NpgsqlCommand(text, con)
             For i = 0 To values.Length - 1
                 cmd.Parameters.AddWithValue("p" & i, values(i))
             Next
@@ -64,9 +65,9 @@ Public Class Browser
     ''' <summary>
     ''' Signs in through the stand-in, which opens the department-approval page.
     ''' </summary>
-    Public Shared Function SignIn(Optional ByVal outlet As String = "OU1") As Browser
+    Public Shared Function SignIn() As Browser
         Dim browser As New Browser
-        browser.Open("SignIn.ashx?UserCode=U1&HoCode=MH1&IndentOutletCode=" & outlet)
+        browser.Open("SignIn.ashx?UserCode=U1&HoCode=MH1&IndentOutletCode=OU1")
         Return browser
     End Function
 
@@ -135,14 +136,19 @@ Public Class Browser
     ''' The src_slno of each listed row, in order.
     ''' </summary>
     Public Function Rows() As String()
-        Return Regex.Matches(Page, "\$hiddsrcslno"" [^>]*value=""([^""]*)""").Cast(Of Match).Select(Function(m) m.Groups(1).Value).ToArray()
+        Return RowValues("hiddsrcslno")
     End Function
 
     ''' <summary>
     ''' The status box of each row that shows one.
     ''' </summary>
     Public Function Statuses() As String()
-        Return Regex.Matches(Page, "\$txtStatus"" [^>]*value=""([^""]*)""").Cast(Of Match).Select(Function(m) m.Groups(1).Value).ToArray()
+        Return RowValues("txtStatus")
+    End Function
+
+    ' The value of the row control with this ID, in each row that renders it.
+    Private Function RowValues(ByVal id As String) As String()
+        Return Regex.Matches(Page, "\$" & id & """ [^>]*value=""([^""]*)""").Cast(Of Match).Select(Function(m) m.Groups(1).Value).ToArray()
     End Function
 
     Public Function Text(ByVal id As String) As String
