@@ -78,9 +78,7 @@ Partial Public Class Indent_Default
                     End If
                     ddlclinic.Visible = False
                     spClinic.Visible = False
-                    ' FillData reads the ReqType left by FillGrid just above. When an outlet
-                    ' matched, ReqType is "S" and store requests load. When FillGrid was skipped,
-                    ' ReqType is still Nothing and FillData falls back to "P".
+                    ' radStore is checked above, so FillData loads store requests.
                     FillData()
                 End If
             Else
@@ -184,6 +182,7 @@ Partial Public Class Indent_Default
                 If MhCode.Length = 0 Then
                     MhCode = Session("HoCode")
                 End If
+                Me.MHCode = MhCode
 
                 User_Code = Session("UserCode")
                 strFdate = txtFDate.Value
@@ -293,11 +292,12 @@ Partial Public Class Indent_Default
                 Call objGenFun.ConvertToDate(StrTdate, Tdate, "dd/MM/yyyy")
             End If
 
+            If (radStore.Checked) Then ReqType = "S"
             If (ReqType = "S") Then
                 objGenFun.RunScript(Me, "  $('#typeStore').addClass('ActiveButton');", True)
             Else
-                ' ReqType stays "S" only when a caller set it earlier in this request. Anything
-                ' else, including Nothing, becomes "P".
+                ' ReqType is "S" when the store option is checked or a caller set it earlier in
+                ' this request. Anything else, including Nothing, becomes "P".
                 ReqType = "P"
                 objGenFun.RunScript(Me, "$('#typePharma').addClass('ActiveButton');", True)
             End If
@@ -400,13 +400,15 @@ Partial Public Class Indent_Default
                 l_dt = New IndentBLL().GetItemApproveDetails(SR_NO)
                 If (l_dt.Rows.Count > 0) Then
                     Dim cancel As String = ""
+                    Dim LiveItems As Integer = 0
                     For i As Integer = 0 To l_dt.Rows.Count - 1
 
                         ' A null cancel flag counts as not cancelled. Cancelled rows add to no
-                        ' count but stay in Rows.Count. With 3 approved rows and 1 cancelled, the
-                        ' sum is 3 of 4, so the dialog still opens.
+                        ' count, LiveItems included. With 3 approved rows and 1 cancelled, the
+                        ' sum is 3 of 3, so the approved warning shows.
                         cancel = If(IsDBNull(l_dt.Rows(i)("SRC_CANCEL")), "N", l_dt.Rows(i)("SRC_CANCEL"))
                         If (cancel = "N") Then
+                            LiveItems = LiveItems + 1
                             If (Type = "G") Then
                                 If (l_dt.Rows(i)("SRD_GENAUTH") = "Y") Then
                                     GenApprove = GenApprove + 1
@@ -429,7 +431,7 @@ Partial Public Class Indent_Default
 
                     If (Type = "G") Then
 
-                        If (GenApprove + GenReject = l_dt.Rows.Count) Then
+                        If (GenApprove + GenReject = LiveItems) Then
                             If (GenApprove <> 0 And GenReject <> 0) Then
                                 objLocalGenFun.RunScript(Me, "ShowError('Warning','General approval or rejection is already Done');", True)
                                 objGenFun.RunScript(Me, "SetDatatable();", False)
@@ -446,10 +448,10 @@ Partial Public Class Indent_Default
                         End If
                     Else
 
-                        ' The dialog is blocked only when every row is either approved or
+                        ' The dialog is blocked only when every live row is either approved or
                         ' rejected. One pending or partial row lets it open. Example: 3 rows all
                         ' "Y" give 3 = 3 and the approved warning.
-                        If (DepApprove + DepReject = l_dt.Rows.Count) Then
+                        If (DepApprove + DepReject = LiveItems) Then
                             If (DepApprove <> 0 And DepReject <> 0) Then
                                 objLocalGenFun.RunScript(Me, "ShowError('Warning','Department approval or rejection is already Done');", True)
                                 objGenFun.RunScript(Me, "SetDatatable();", False)
@@ -504,10 +506,14 @@ Partial Public Class Indent_Default
             ' Without a central store the outlet list is rebuilt and reset to the session outlet,
             ' so the dropdown choice is not used.
             FillOutlet(Session("HoCode"))
-            ddloutlet.SelectedValue = Session("IndentOutletCode")
-            If (ddloutlet.SelectedIndex > 0) Then
-                FillGrid(ddloutlet.SelectedValue.Trim(), ddlclinic.SelectedValue.Trim(), hdnFilter.Value)
-            End If
+            Try
+                ddloutlet.SelectedValue = Session("IndentOutletCode")
+                If (ddloutlet.SelectedIndex > 0) Then
+                    FillGrid(ddloutlet.SelectedValue.Trim(), ddlclinic.SelectedValue.Trim(), hdnFilter.Value)
+                End If
+            Catch ex As Exception
+                objGenFun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name + " , Exception: " + ex.Message + " Exception Path : " + System.Web.HttpContext.Current.Request.RawUrl, ex, "", "")
+            End Try
         End If
     End Sub
 
@@ -666,10 +672,8 @@ Partial Public Class Indent_Default
                     End If
 
                     l_dt.Clear()
-                    ' MHCode here is the page field, not FillGrid's MhCode parameter. VB names
-                    ' ignore case, so inside FillGrid the parameter hides the field. The field
-                    ' keeps whatever FillData or the clinic change handler set earlier in this
-                    ' request, or Nothing.
+                    ' MHCode here is the page field, which FillGrid, FillData or the clinic change
+                    ' handler set earlier in this request.
                     l_dt = New IndentBLL().GetDeptApproDetails(ItemCode, MHCode, Reqto, StoreCode)
 
                     ' Department approval rows hide the status. Without them, the ItemCheck rows

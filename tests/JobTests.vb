@@ -10,6 +10,7 @@ Public Class JobTests
         Assert.Equal({"S2", "S1", "S3", "S4"}, tab.Rows())
         Assert.Equal({"2", "2", "4"}, {tab.Text("divHigReq"), tab.Text("divLowReq"), tab.Text("divtotReq")})
         Assert.Equal({"Rejected", "Cancelled"}, tab.Statuses())
+        Assert.StartsWith(Day(-1), tab.RowValues("hiddsrddate")(0))
         Assert.Equal(Day(-7), tab.Value("txtFDate"))
         Assert.Equal(Day(0), tab.Value("txtTDate"))
         Assert.Equal({"--Select--", "WARD ONE", "WARD TWO"}, tab.Options("ddloutlet"))
@@ -52,16 +53,15 @@ Public Class JobTests
         tab.PostBack("btnRefresh", "txtFDate", "01/01/2020", "txtTDate", "02/01/2020")
         Assert.Equal(Day(-7), tab.Value("txtFDate"))
         Assert.Equal(Day(0), tab.Value("txtTDate"))
-        ' Without a central store Refresh lists the session outlet through FillData, which shows
-        ' pharmacy requests unless a store search ran earlier in the same request.
-        Assert.Equal({"P1"}, tab.Rows())
+        ' Without a central store Refresh lists the session outlet's requests of the chosen type.
+        Assert.Equal({"S2", "S1", "S3", "S4"}, tab.Rows())
     End Sub
 
     <Fact>
     Public Sub J6_ClearResetsToYesterdayAndTheSessionOutlet()
         Seed(False)
         Dim tab = Browser.SignIn()
-        tab.PostBack("btnClear", "txtFDate", "01/01/2020", "ddloutlet", "OU2")
+        tab.PostBack("btnClear", "txtFDate", "01/01/2020", "ddloutlet", "OU2", "ctl00$DoctorContentPlaceHolder$MainRad", "radPharmecy")
         Assert.Equal(Day(-1), tab.Value("txtFDate"))
         Assert.Equal(Day(0), tab.Value("txtTDate"))
         Assert.Contains("<option selected=""selected"" value=""0"">--Select--</option>", tab.Page)

@@ -101,7 +101,7 @@ Public Class RuleTests
         Assert.Contains("ShowError('Warning','Department approval or rejection is already Done');", tab.Page)
         tab.Page = list
         tab.ClickEdit("S3")
-        Assert.Contains("Display('S3','OU1','MH1','S');", tab.Page)
+        Assert.Contains("ShowError('Warning','Department approval is already done');", tab.Page)
         Sql("UPDATE requisition_item SET srd_depauth = 'R' WHERE src_slno = 'S1'")
         tab.Page = list
         tab.ClickEdit("S1")

@@ -147,7 +147,7 @@ Public Class Browser
     End Function
 
     ' The value of the row control with this ID, in each row that renders it.
-    Private Function RowValues(ByVal id As String) As String()
+    Public Function RowValues(ByVal id As String) As String()
         Return Regex.Matches(Page, "\$" & id & """ [^>]*value=""([^""]*)""").Cast(Of Match).Select(Function(m) m.Groups(1).Value).ToArray()
     End Function
 

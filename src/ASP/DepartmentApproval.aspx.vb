@@ -416,7 +416,7 @@ Namespace ASP
         Public Sub __DataBinding__control12(ByVal sender As Object, ByVal e As EventArgs)
             Dim target As HtmlInputHidden = CType(sender, HtmlInputHidden)
             Dim container As RepeaterItem = CType(target.BindingContainer, RepeaterItem)
-            target.Value = Convert.ToString(container.DataItem("Psc_desc"), CultureInfo.CurrentCulture)
+            target.Value = Convert.ToString(container.DataItem("srd_date"), CultureInfo.CurrentCulture)
         End Sub
 
         <DebuggerNonUserCode()>
