@@ -373,7 +373,6 @@ Partial Public Class Indent_Default
                 Dim Req_To As String
                 Dim imgbtn As System.Web.UI.WebControls.ImageButton
                 SR_NO = e.CommandArgument
-                imgbtn = New System.Web.UI.WebControls.ImageButton
                 imgbtn = CType(e.Item.FindControl("imgedit"), System.Web.UI.WebControls.ImageButton)
 
                 Outlet_Code = imgbtn.Attributes.Item("data-OUCODE")
@@ -644,7 +643,7 @@ Partial Public Class Indent_Default
         objGenFun.RunScript(Me, "ShowError('Warning','" + System.Web.HttpUtility.JavaScriptStringEncode(txthdnalert.Value) + "')", False)
 
     End Sub
-    Protected Sub RptItemDeteails_ItemDataBound(ByVal sender As Object, ByVal e As System.Web.UI.WebControls.RepeaterItemEventArgs) Handles RptItemDetails.ItemDataBound
+    Protected Sub RptItemDetails_ItemDataBound(ByVal sender As Object, ByVal e As System.Web.UI.WebControls.RepeaterItemEventArgs) Handles RptItemDetails.ItemDataBound
         Dim l_dt As New DataTable
         Dim Srno As String
         Dim objIndent As New IndentBLL
@@ -686,11 +685,11 @@ Partial Public Class Indent_Default
                             ' status again, and a later cancellation replaces "Rejected" with
                             ' "Cancelled". Once a rejection hides the edit button it stays hidden;
                             ' a cancellation alone leaves it visible.
-                            For Fk As Integer = 0 To l_dt.Rows.Count - 1
-                                Dim avl_GT_Qty, avl_canc As Object
-                                avl_GT_Qty = IIf(IsDBNull(l_dt.Rows(Fk)("SRD_DEPAUTH")), "", l_dt.Rows(Fk)("SRD_DEPAUTH"))
-                                avl_canc = IIf(IsDBNull(l_dt.Rows(Fk)("src_cancel")), "", l_dt.Rows(Fk)("src_cancel"))
-                                If avl_GT_Qty = "R" Then
+                            For i As Integer = 0 To l_dt.Rows.Count - 1
+                                Dim avl_DepAuth, avl_canc As Object
+                                avl_DepAuth = IIf(IsDBNull(l_dt.Rows(i)("SRD_DEPAUTH")), "", l_dt.Rows(i)("SRD_DEPAUTH"))
+                                avl_canc = IIf(IsDBNull(l_dt.Rows(i)("src_cancel")), "", l_dt.Rows(i)("src_cancel"))
+                                If avl_DepAuth = "R" Then
                                     DirectCast(e.Item.FindControl("txtStatus"), System.Web.UI.HtmlControls.HtmlInputText).Value = "Rejected"
                                     DirectCast(e.Item.FindControl("txtStatus"), System.Web.UI.HtmlControls.HtmlInputText).Visible = True
                                     DirectCast(e.Item.FindControl("imgedit"), System.Web.UI.WebControls.ImageButton).Visible = False
@@ -699,7 +698,7 @@ Partial Public Class Indent_Default
                                     DirectCast(e.Item.FindControl("txtStatus"), System.Web.UI.HtmlControls.HtmlInputText).Value = "Cancelled"
                                     DirectCast(e.Item.FindControl("txtStatus"), System.Web.UI.HtmlControls.HtmlInputText).Visible = True
                                 End If
-                                If avl_GT_Qty <> "R" And avl_canc <> "Y" Then
+                                If avl_DepAuth <> "R" And avl_canc <> "Y" Then
                                     DirectCast(e.Item.FindControl("txtStatus"), System.Web.UI.HtmlControls.HtmlInputText).Visible = False
                                 End If
                             Next
